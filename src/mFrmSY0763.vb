@@ -200,6 +200,8 @@ Public Class mFrmSY0763
 
         Dim intWk As Integer
 
+        ' Mono raises Shown also for a form that Load has closed (message 90): nothing is left to show.
+        If Me.IsDisposed Then Exit Sub
         '共通メニューからの起動
 
         'イベントを設定
@@ -467,6 +469,8 @@ Public Class mFrmSY0763
 
         ' 画面項目定義のＸＭＬ の読込
         Call subXml_画面定義_Read()
+        ' An unreadable definition has closed the form, and FormClosed the connection: stop here.
+        If Me.IsDisposed Then Exit Sub
 
         '数量の少数桁数をマスタから取得する
         gintIniCYOUAI = 0
@@ -537,6 +541,10 @@ Public Class mFrmSY0763
 
 #Region "Sub"
     Private Sub subCommand_処理()
+
+    End Sub
+
+    Private Sub subGetSnameNM()
 
     End Sub
 
@@ -1563,7 +1571,7 @@ Public Class mFrmSY0763
         ' slip. For example, OTOTAL 10000 and a summed DATA1 of 3000 give BALANCE 7000. A slip
         ' with no payment rows gets 0 through NVL, so its BALANCE equals OTOTAL.
         strSQL = strSQL & "         ,NVL(G.TEN01,    0 )  AS RECEIVED" & vbNewLine
-        strSQL = strSQL & "         ,NVL(A.OTOTAL, 　0 ) - NVL(G.BALANCE, 0 )  AS BALANCE" & vbNewLine
+        strSQL = strSQL & "         ,NVL(A.OTOTAL,  0 ) - NVL(G.BALANCE, 0 )  AS BALANCE" & vbNewLine
         strSQL = strSQL & "         ,NVL(A.MEMO1,   ' ')  AS MEMO1" & vbNewLine
         strSQL = strSQL & "         ,NVL(A.MEMO2,   ' ')  AS MEMO2" & vbNewLine
         strSQL = strSQL & "         ,NVL(A.MEMO3,   ' ')  AS MEMO3" & vbNewLine
