@@ -22,13 +22,17 @@ Public Class Script
     ''' <summary>Lays the shipped settings with the given element values (name, value pairs), and no screen definition.</summary>
     Public Shared Sub Settings(ParamArray edits() As String)
         Directory.CreateDirectory(IniDir)
+        File.WriteAllText(SettingsFile, SettingsText(edits))
+        File.Delete(DefinitionFile)
+    End Sub
+
+    Public Shared Function SettingsText(ParamArray edits() As String) As String
         Dim strXml As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "INI", "初期設定.xml"))
         For i As Integer = 0 To edits.Length - 2 Step 2
             strXml = Regex.Replace(strXml, "<" & edits(i) & "( />|>[^<]*</" & edits(i) & ">)", "<" & edits(i) & ">" & edits(i + 1) & "</" & edits(i) & ">")
         Next
-        File.WriteAllText(SettingsFile, strXml)
-        File.Delete(DefinitionFile)
-    End Sub
+        Return strXml
+    End Function
 
     ''' <summary>Empties the data tables of the stand-in database, then runs the statements.</summary>
     Public Shared Sub Data(ParamArray statements() As String)
