@@ -52,7 +52,7 @@ Public Class Script
         End Get
     End Property
 
-    Private Shared Function TopForm() As Form
+    Public Shared Function TopForm() As Form
         Return Application.OpenForms.Cast(Of Form)().LastOrDefault()
     End Function
 
