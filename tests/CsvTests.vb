@@ -25,6 +25,7 @@ Public Class CsvTests
          .Save(Path.Combine(mDir, "前受.txt")) _
          .Act(Sub() Assert.Equal("ファイル名の拡張子は .csv にしてください。", Script.Range.CntFP.mcntFPstrMsg)).Key(1).Run()
         Assert.False(File.Exists(Path.Combine(mDir, "前受.txt")))
+        Assert.Contains("<XmlCSV_WRITE_PATHLast>" & mDir & "</XmlCSV_WRITE_PATHLast>", File.ReadAllText(Script.SettingsFile))
         Dim T As String = Orders.Today
         Assert.Equal({"売上モニター(SY0763)", "",
                       "伝票日付,時刻,Reg,伝票番号,区分,得意先,担当者,行,商品コード,仕入先,部門,名　称,数量,原単価,売単価,値引,売上合計,税抜売上,原価合計" & New String(","c, 12) & "備考",
@@ -124,6 +125,20 @@ Public Class CsvTests
         Assert.Contains(",名　称,EOSCD ,数量,", lines(2))
         Assert.Equal("10,本店," & Orders.Today & ",143059,1,101,取置中,ヤマダ(123),=""0312345678"",7,佐藤,B101,0,夕方,10,本店,1,4901,牛乳,777,55,3,2,,500,0,1000,909,,4000,6000,メモ1", lines(3))
         Assert.Contains(",2,0,食品,0,0,3,1,,200,", lines(4))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedQueryIsLoggedAndFindsNothing()
+        Script.Settings("XmlLOG_PATH", mDir)
+        Orders.Insert("ALTER TABLE BUMON RENAME COLUMN NM TO NM_X")
+        Dim s As New Script
+        Try
+            s.Key(8).Answer().Key(1).Run()
+        Finally
+            Script.Data("ALTER TABLE BUMON RENAME COLUMN NM_X TO NM")
+        End Try
+        Assert.Equal({"該当するデータがありません。"}, s.Messages)
+        Assert.Contains("ELSE NVL(G3.NM, '未登録')", File.ReadAllText(Path.Combine(mDir, "ERR_" & Orders.Today & ".log"), SJIS))
     End Sub
 
     <Fact>

@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class EndTests
 
-    Private Shared Function Xdotool(ByVal strArgs As String) As String
+    Friend Shared Function Xdotool(ByVal strArgs As String) As String
         Using p = Process.Start(New ProcessStartInfo("xdotool", strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim strOut As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()

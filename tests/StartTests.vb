@@ -67,17 +67,24 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub F3PutsTheDateRangesBack()
+    Public Sub F3PutsTheDateRangesBackByClickAndByKeyboard()
         Script.Settings()
         Script.Data()
+        Dim strFrom As String = Format(Now.AddMonths(-1), "yyyy/MM/dd")
         Dim s As New Script
         s.Act(Sub()
                   Script.Range.txt日付From.Text = "2020/01/01"
                   Script.Range.txt年月日To.Text = "2020/12/31"
               End Sub).Key(3).Act(Sub()
-                                      Assert.Equal(Format(Now.AddMonths(-1), "yyyy/MM/dd"), Script.Range.txt日付From.Text)
+                                      Assert.Equal(strFrom, Script.Range.txt日付From.Text)
                                       Assert.Equal(Format(Now.AddMonths(1), "yyyy/MM/dd"), Script.Range.txt年月日To.Text)
-                                  End Sub).Key(1).Run()
+                                      Script.Range.txt日付From.Text = "2020/01/01"
+                                      ' Real key presses through the X server, to the window under the pointer.
+                                      Dim pt As Point = Script.Range.PointToScreen(New Point(500, 300))
+                                      EndTests.Xdotool("mousemove " & pt.X & " " & pt.Y & " key F3")
+                                  End Sub) _
+         .Step(Function() Script.Range.txt日付From.Text = strFrom, Sub() EndTests.Xdotool("key F1")).Run()
+        Assert.Null(gFrmプリント範囲)
     End Sub
 
     <Fact>
