@@ -171,6 +171,8 @@ Partial Public Class RptSY0763_Out
         Me.Fields("JAN").Value = Format(mRow_M.Item("JAN"), "############0")
         If CInt(mRow_M.Item("SIIRE")) > 0 Then
             Me.Fields("SIIRE").Value = Format(mRow_M.Item("SIIRE"), "#####0")
+        Else
+            Me.Fields("SIIRE").Value = ""
         End If
 
         Me.Fields("BUMON").Value = Format(mRow_M.Item("BUMON"), "###0")
