@@ -40,7 +40,7 @@ Namespace Frmプリント範囲
         Public ReadOnly CntHP As New CntHP
         Public ReadOnly CntFP As New CntFP
         Public ReadOnly lbl年月 As New Label
-        Public ReadOnly gbx1 As New GroupBox
+        Private ReadOnly gbx1 As New GroupBox
         Public ReadOnly chk1_1 As New CheckBox, chk1_2 As New CheckBox, chk1_3 As New CheckBox
         Public ReadOnly txt店舗From As New NnsTextBox.NnsTextBox, txt店舗To As New NnsTextBox.NnsTextBox
         Public ReadOnly txt年月From As New NnsTextBox.NnsTextBox, txt年月To As New NnsTextBox.NnsTextBox

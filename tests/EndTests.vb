@@ -33,6 +33,7 @@ Public Class EndTests
             Assert.True(p.WaitForExit(20000))
         End Using
         Assert.False(File.Exists(Path.Combine(strDir, "INI", "SY0763_前受情報.xml")))
+        Directory.Delete(strDir, True)
     End Sub
 
     <Fact>
