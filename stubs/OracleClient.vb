@@ -7,7 +7,7 @@ Imports Npgsql
 Namespace System.Data.OracleClient
 
     Public Class OracleConnection
-        Public ReadOnly Inner As NpgsqlConnection
+        Friend ReadOnly Inner As NpgsqlConnection
 
         Public Sub New()
             Inner = New NpgsqlConnection()
