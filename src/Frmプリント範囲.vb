@@ -282,7 +282,6 @@ Namespace Frmプリント範囲
                     mpbrBar.Maximum = Math.Max(mcntFPintPbar(0), 0)
                     mpbrBar.Value = Math.Min(Math.Max(mcntFPintPbar(1), 0), mpbrBar.Maximum)
             End Select
-            Refresh()
         End Sub
     End Class
 

@@ -129,12 +129,12 @@ Namespace DataDynamics.ActiveReports
                 xdoc.Load(s)
             End Using
             For Each xs As XmlElement In xdoc.DocumentElement.SelectNodes("Section")
-                Dim sec As Section = CType(Activator.CreateInstance(GetType(Section).Assembly.GetType("DataDynamics.ActiveReports." & xs.GetAttribute("Type"))), Section)
+                Dim sec As Section = CType(fncCreate(xs), Section)
                 sec.Name = xs.GetAttribute("Name")
                 sec.DataField = xs.GetAttribute("DataField")
                 If xs.HasAttribute("Height") Then sec.Height = CSng(Val(xs.GetAttribute("Height")))
                 For Each xc As XmlElement In xs.SelectNodes("Control")
-                    Dim c As ARControl = CType(Activator.CreateInstance(GetType(Section).Assembly.GetType("DataDynamics.ActiveReports." & xc.GetAttribute("Type"))), ARControl)
+                    Dim c As ARControl = CType(fncCreate(xc), ARControl)
                     c.Name = xc.GetAttribute("Name")
                     c.Text = xc.GetAttribute("Text")
                     c.DataField = xc.GetAttribute("DataField")
@@ -146,6 +146,11 @@ Namespace DataDynamics.ActiveReports
                 Sections.Add(sec)
             Next
         End Sub
+
+        ''' <summary>A new section or control of the element's Type.</summary>
+        Private Shared Function fncCreate(ByVal x As XmlElement) As Object
+            Return Activator.CreateInstance(GetType(Section).Assembly.GetType("DataDynamics.ActiveReports." & x.GetAttribute("Type")))
+        End Function
 
         Public Sub Run()
             Document = New Document.Document
