@@ -18,17 +18,19 @@ Public Class mFrmRptPrint
         MyBase.OnLoad(e)
         Dim rpt As New RptSY0763_Out
         rpt.Run()
+        ' Printed or exported, the window ends its ShowDialog by DialogResult: Mono drops Close() while
+        ' another modal form (the range form, still active after a key press) is the active window.
         Select Case gintPrintType
             Case 1
                 Viewer1.Document = rpt.Document
             Case 2
                 If gstrPrinterNm <> "" Then rpt.Document.Printer.PrinterName = gstrPrinterNm
                 rpt.Document.Print(False, False)
-                Close()
+                DialogResult = DialogResult.OK
             Case 3
                 Dim objPdf As New DataDynamics.ActiveReports.Export.Pdf.PdfExport
                 objPdf.Export(rpt.Document, gobjCommDB.mstrCSV_Write_File_Name)
-                Close()
+                DialogResult = DialogResult.OK
         End Select
     End Sub
 End Class

@@ -71,6 +71,11 @@ Public Class Script
         Return Act(Sub() gFrmプリント範囲.CntFP.mbtnKey(intKey).PerformClick())
     End Function
 
+    ''' <summary>Presses function key intKey through the X server, on the range form focused as a window manager focuses it.</summary>
+    Public Function Press(ByVal intKey As Integer) As Script
+        Return Act(Sub() EndTests.Xdotool("windowfocus " & gFrmプリント範囲.Handle.ToInt64() & " key F" & intKey))
+    End Function
+
     ''' <summary>Notes the text of the message box that opens and answers it.</summary>
     Public Function Answer() As Script
         Return [Step](Function() TypeOf TopForm() Is Form AndAlso TopForm().GetType.Name = "MessageBoxForm",

@@ -46,18 +46,27 @@ Public Class ReportTests
         Assert.Equal(Expected, lines)
     End Sub
 
+    ''' <summary>By key and by click, the report window closes itself once printed and the range form takes keys again.</summary>
     <Fact>
-    Public Sub F6PrintsTheReport()
+    Public Sub F6PrintsTheReportByKeyAndByClick()
         Script.Settings()
         Orders.Insert()
         Dim strPrinter As String = Path.Combine(Path.GetTempPath(), "SY0763_PRINTER", "default.txt")
         File.Delete(strPrinter)
         Dim s As New Script
-        s.Act(Sub() Script.Range.chk1_2.Checked = True).Key(6) _
-         .Act(Sub() Assert.Equal("印刷が終了しました。", Script.Range.CntFP.mcntFPstrMsg)).Key(1).Run()
+        s.Act(Sub() Script.Range.chk1_2.Checked = True).Press(6) _
+         .Step(Function() Script.Range.CntFP.mcntFPstrMsg = "印刷が終了しました。",
+               Sub()
+                   Assert.False(Application.OpenForms.OfType(Of mFrmRptPrint)().Any(Function(f) f.Visible))
+                   Assert.Equal(Expected, Fold(File.ReadAllLines(strPrinter)))
+                   File.Delete(strPrinter)
+               End Sub).Key(6) _
+         .Act(Sub() Assert.Equal("印刷が終了しました。", Script.Range.CntFP.mcntFPstrMsg)).Press(1).Run()
         Assert.Equal(Expected, Fold(File.ReadAllLines(strPrinter)))
+        Assert.Null(gFrmプリント範囲)
     End Sub
 
+    ''' <summary>F7 by key: the report window closes itself once exported and the range form is back in front.</summary>
     <Fact>
     Public Sub F7ExportsToTheChosenFile()
         Script.Settings()
@@ -66,7 +75,7 @@ Public Class ReportTests
         Directory.CreateDirectory(strDir)
         Dim messages As New List(Of String)
         Dim s As New Script
-        s.Act(Sub() Script.Range.chk1_2.Checked = True).Key(7) _
+        s.Act(Sub() Script.Range.chk1_2.Checked = True).Press(7) _
          .Step(Function() Script.TopForm().GetType.Name = "DialogForm", Sub() messages.Add(Script.Range.CntFP.mcntFPstrMsg)) _
          .Save(Path.Combine(strDir, "前受.pdf")) _
          .Act(Sub() messages.Add(Script.Range.CntFP.mcntFPstrMsg)) _
