@@ -79,10 +79,7 @@ Public Class StartTests
                                       Assert.Equal(strFrom, Script.Range.txt日付From.Text)
                                       Assert.Equal(Format(Now.AddMonths(1), "yyyy/MM/dd"), Script.Range.txt年月日To.Text)
                                       Script.Range.txt日付From.Text = "2020/01/01"
-                                      ' Real key presses through the X server, to the window under the pointer.
-                                      Dim pt As Point = Script.Range.PointToScreen(New Point(500, 300))
-                                      EndTests.Xdotool("mousemove " & pt.X & " " & pt.Y & " key F3")
-                                  End Sub) _
+                                  End Sub).Press(3) _
          .Step(Function() Script.Range.txt日付From.Text = strFrom, Sub() EndTests.Xdotool("key F1")).Run()
         Assert.Null(gFrmプリント範囲)
     End Sub
