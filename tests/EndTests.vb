@@ -23,7 +23,7 @@ Public Class EndTests
         Using p = Process.Start(New ProcessStartInfo("mono", "SY0763.exe") With {.WorkingDirectory = strDir, .UseShellExecute = False})
             Dim strWindow As String = ""
             For i As Integer = 1 To 100
-                strWindow = Xdotool("search --name ^SY0763$")
+                strWindow = Xdotool("search --onlyvisible --name ^SY0763$")
                 If strWindow <> "" Then Exit For
                 Threading.Thread.Sleep(200)
             Next
