@@ -45,7 +45,7 @@ Partial Public Class RptSY0763_Out
         Else
             Me.lblH9.Left = 2.008
             Me.lblH10.Left = 2.341
-            Me.lblEOSCD.Visible = True
+            Me.lblEOSCD.Visible = False
             Me.lblGYO.Left = 2.008
             Me.lblJAN.Left = 2.341
         End If
@@ -156,8 +156,8 @@ Partial Public Class RptSY0763_Out
         Me.Fields("DENP").Value = Format(mRow_M.Item("DENP"), "#######0")
         Me.Fields("STAT_NM").Value = mRow_M.Item("STAT_NM").ToString
         ' The customer code is appended in brackets only when it is above 0, so a name with code
-        ' 15 prints as "name(15)". KYAKU must not be DBNull, because CInt is applied to it.
-        If CInt(mRow_M.Item("KYAKU")) > 0 Then
+        ' 15 prints as "name(15)". KYAKU must not be DBNull, because CLng is applied to it.
+        If CLng(mRow_M.Item("KYAKU")) > 0 Then
             Me.Fields("KYAKU_NM").Value = mRow_M.Item("KYAKU_NM").ToString & "(" & _
                                                 mRow_M.Item("KYAKU").ToString & ")"
         Else
@@ -428,7 +428,7 @@ Partial Public Class RptSY0763_Out
                             End If
                             dtbTitle.Rows.Add(drowTitle)
                         End If
-                        If .gudt項目Data(intI).mintFlag = 10 Or .gudt項目Data(intI).mintFlag = 10 Then
+                        If .gudt項目Data(intI).mintFlag = 10 Or .gudt項目Data(intI).mintFlag = 11 Then
                             intJ = intJ + 1
                             drowTitle = dtbTitle.NewRow
                             drowTitle("POSY") = .gudt項目Data(intI).mintPosY

@@ -685,10 +685,6 @@ Public Class mFrmSY0763
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm10 & ","
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm11 & ","  '20130523
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm12 & ","  '20130523
-        ' The EOSCD heading follows the same flag as the EOSCD column in the query.
-        If gintEOSCD = 1 Then
-            strOutData = strOutData & "EOSCD ,"
-        End If
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm13 & ","
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm14 & ","
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm15 & ","
@@ -696,6 +692,11 @@ Public Class mFrmSY0763
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm17 & ","
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm18 & ","
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm19 & ","
+        ' The EOSCD heading follows the same flag as the EOSCD column in the query, and stands at
+        ' its place in the data line: after the 19th field, NM.
+        If gintEOSCD = 1 Then
+            strOutData = strOutData & "EOSCD ,"
+        End If
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm20 & ","
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm21 & ","
         strOutData = strOutData & gudt帳票ヘッダー項目Data(ii).mstrHeaderNm22 & ","
@@ -763,7 +764,7 @@ Public Class mFrmSY0763
             strOutData = strOutData & r.Item("STAT_NM").ToString & ","          ' 区分名
             ' A customer with a code above 0 is shown as name(code), so code 123 gives
             ' "KYAKU_NM(123)". Code 0 shows the name alone.
-            If 0 < CInt(r.Item("KYAKU").ToString) Then
+            If 0 < CLng(r.Item("KYAKU").ToString) Then
                 strOutData = strOutData & r.Item("KYAKU_NM").ToString & "(" & r.Item("KYAKU").ToString & "),"                   '得意先
             Else
                 strOutData = strOutData & r.Item("KYAKU_NM").ToString & ","            '得意先
@@ -1326,7 +1327,7 @@ Public Class mFrmSY0763
 
     ''' <summary>
     ''' Runs strSQL and loads the rows into gDBTableM. Returns the row count, or -1 after logging
-    ''' the statement when the query throws.
+    ''' the statement and the exception when the query throws.
     ''' </summary>
     Private Function fncDATA_Get(ByVal strSQL) As Integer
 
@@ -1344,7 +1345,7 @@ Public Class mFrmSY0763
             fncDATA_Get = gDBTableM.Rows.Count
 
         Catch ex As Exception
-            gobjCommDB.psbログ出力ERR("," & gstrPGMID, strSQL, Nothing)
+            gobjCommDB.psbログ出力ERR("," & gstrPGMID, strSQL, ex)
             mdecRec_Cnt_M = 0
             Return -1
         End Try
@@ -1798,9 +1799,12 @@ Public Class mFrmSY0763
             strSQL = strSQL & " AND      I1.PACKFLAG IN (0, 3)" & vbNewLine
         End If
 
-        ' Lines are matched back to the orders in A on company and slip number only.
+        ' Lines are matched back to the orders in A on company, date, store and slip number. The
+        ' store is A.OTENPO for status 1 and 3 and A.TENPO for status 2, as in the halves of G.
         strSQL = strSQL & ") G" & vbNewLine
         strSQL = strSQL & " ON      (A.KAISYA = G.KAISYA" & vbNewLine
+        strSQL = strSQL & " AND      A.S_DATE = G.S_DATE" & vbNewLine
+        strSQL = strSQL & " AND      G.TENPO  = CASE WHEN A.ORDERSTAT = 2 THEN A.TENPO ELSE A.OTENPO END" & vbNewLine
         strSQL = strSQL & " AND      A.DENP   = G.DENP)" & vbNewLine
         ' The CSV file is written in this row order.
         strSQL = strSQL & " ORDER BY A.OTENPO, A.REGNO, A.ORDERSTAT, A.DENP, G.GYO" & vbNewLine
@@ -2040,7 +2044,7 @@ Public Class mFrmSY0763
                     .txt店舗From.Focus()
                     .txt店舗From.SelectAll()
                 Else
-                    .txt年月日From.Focus()
+                    .txt日付From.Focus()
                     .txt日付From.SelectAll()
                 End If
             Else

@@ -122,9 +122,25 @@ Public Class CsvTests
         Dim s As New Script
         s.Key(8).Save(strFile).Key(1).Run()
         Dim lines = File.ReadAllLines(strFile, SJIS)
-        Assert.Contains(",名　称,EOSCD ,数量,", lines(2))
+        ' The heading stands at the place of the code in the data lines, after NM.
+        Assert.Equal(19, Array.IndexOf(lines(2).Split(","c), "EOSCD "))
         Assert.Equal("10,本店," & Orders.Today & ",143059,1,101,取置中,ヤマダ(123),=""0312345678"",7,佐藤,B101,0,夕方,10,本店,1,4901,牛乳,777,55,3,2,,500,0,1000,909,,4000,6000,メモ1", lines(3))
         Assert.Contains(",2,0,食品,0,0,3,1,,200,", lines(4))
+    End Sub
+
+    <Fact>
+    Public Sub OrdersSharingASlipNumberKeepTheirOwnLines()
+        Script.Settings()
+        Dim Y As String = Format(Now.AddDays(-1), "yyyyMMdd")
+        Orders.Insert("INSERT INTO REQODR (KAISYA, S_DATE, TENPO, REGNO, DENP, ORDERSTAT, KYAKU, NM, DDATE, OTENPO, OTIME, OTANTO, RTENPO) VALUES " &
+                      "(1, " & Orders.Today & ", 20, 1, 101, 1, 1234567890123, 'オオタ', " & Orders.Today & ", 20, 150000, 8, 20), (1, " & Y & ", 10, 1, 101, 1, 5, 'キムラ', " & Y & ", 10, 110000, 7, 10)",
+                      "INSERT INTO TRTZM (KAISYA, S_DATE, TENPO, REGNO, DENP, GYO, JAN, MKUBN, PACKFLAG) VALUES (1, " & Orders.Today & ", 20, 1, 101, 1, 4902, 0, 0), (1, " & Y & ", 10, 1, 101, 1, 4903, 0, 0)")
+        Dim strFile As String = Path.Combine(mDir, "denp.csv")
+        Dim s As New Script
+        s.Key(8).Save(strFile).Key(1).Run()
+        Dim lines = File.ReadAllLines(strFile, SJIS).Skip(3).Select(Function(l) l.Split(","c)).Where(Function(f) f(5) = "101")
+        Assert.Equal({"10 " & Y & " キムラ(5) 1 4903", "10 " & Orders.Today & " ヤマダ(123) 1 4901", "10 " & Orders.Today & " ヤマダ(123) 2 0", "20 " & Orders.Today & " オオタ(1234567890123) 1 4902"},
+                     lines.Select(Function(f) String.Join(" ", f(0), f(2), f(7), f(16), f(17))).OrderBy(Function(l) l, StringComparer.Ordinal))
     End Sub
 
     <Fact>

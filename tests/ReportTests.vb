@@ -105,16 +105,18 @@ Public Class ReportTests
     <Fact>
     Public Sub SwitchesOfTheSettingsAndTheDefinitionShapeTheReport()
         Script.Settings("Xml下代表示", "0", "XmlTotalPage", "1")
-        Orders.Insert("INSERT INTO SNAME VALUES (1, 999, 73, 'EOSCD', 1)", "INSERT INTO EOSCD VALUES (1, 10, 55, 4901, 777)")
+        Orders.Insert("INSERT INTO SNAME VALUES (1, 999, 73, 'EOSCD', 1)", "INSERT INTO EOSCD VALUES (1, 10, 55, 4901, 777)", "UPDATE REQODR SET KYAKU = 1234567890123 WHERE DENP = 101")
         Dim s As New Script
         s.Key(1).Run()
         Dim sjis = Text.Encoding.GetEncoding("Shift_JIS")
-        File.WriteAllText(Script.DefinitionFile, File.ReadAllText(Script.DefinitionFile, sjis).Replace("1:売上 2:返品　　　　 ,000000001", "1:売上 2:返品　　　　 ,000000000"), sjis)
+        File.WriteAllText(Script.DefinitionFile, File.ReadAllText(Script.DefinitionFile, sjis).Replace("1:売上 2:返品　　　　 ,000000001", "1:売上 2:返品　　　　 ,000000000").Replace("売上店舗*:     ,0001", "売上店舗*:     ,0011"), sjis)
         Dim lines As String() = Nothing
         s = New Script
         s.Key(5).Report(Sub(f) lines = Fold(f.Viewer1.Document.Lines)).Key(1).Run()
         Assert.Equal("PGMID: SY0763 Ver: Ver 1.0.0.0 売上モニター SEQ: 0 総頁:", lines(0))
+        Assert.Equal("売上店舗: 自由選択", lines(2))
         Assert.Equal("取引区分 : 1", lines(5))
+        Assert.Contains(" ヤマダ(1234567890123) ", lines(13))
         ' lblH15 goes with DKINS: header A of the default definition names it 売単価.
         Assert.Equal("商品コード 仕入先 部門 名　称 数量 原単価 値引 売上合計 税抜売上 原価合計", lines(11))
         Assert.Equal({"1 4901 777 55 3 牛乳 2 500 0 1,000 909", "2 0 3 食品 1 200 20 180 180"}, lines.Skip(15).Take(2))
