@@ -12,7 +12,7 @@ Partial Public Class RptSY0763_Out
     ''' condition header, registers every field FetchData writes, and sets the progress bar maximum
     ''' to the row count.
     ''' </summary>
-    Private Sub RptSY0000_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub RptSY0763_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
 
         ' With gintIniTotalPage = 1 only the total page count stays visible. SummaryRunning.All
         ' keeps that count running across the whole report instead of restarting per group.
@@ -102,8 +102,9 @@ Partial Public Class RptSY0763_Out
         Me.Fields.Add("BALANCE")
 
         'Add 2013/03/21
-        i = 0
-        ' Counters start fresh for this run. The i = 0 above makes the first detail line white.
+        mintDetailCnt = 0
+        ' Counters start fresh for this run. The mintDetailCnt = 0 above makes the first detail line
+        ' white.
         mintPage = 0
         mintGyo = 0
 
@@ -119,17 +120,17 @@ Partial Public Class RptSY0763_Out
         Me.Fields("DATE").Value = Format(Now, "印字日時 : yyyy年MM月dd日 HH:mm:ss")
         'ADD end 2015.02.18
 
-        gcntFP.mcntFPintPbar(0) = mintDitailMax
+        gcntFP.mcntFPintPbar(0) = mintDetailMax
     End Sub
     ''' <summary>
     ''' Hands over one gDBTableM row per call and sets EOF once every row has been passed. With an
     ''' empty table the first call already sets EOF.
     ''' </summary>
-    Private Sub RptSY0000_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub RptSY0763_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         Dim intCOLUM_MAX As Integer = gDBTableM.Columns.Count
         Dim idx_Column As Integer = 0
 
-        If mintI > mintDitailMax - 1 Then
+        If mintI > mintDetailMax - 1 Then
             eArgs.EOF = True
             Exit Sub
         End If
@@ -233,14 +234,14 @@ Partial Public Class RptSY0763_Out
             "(予約状況：" & lblSTAT_NM.Text & ")\" & _
             "(伝票番号：" & lblDENP.Text & ")")
 
-        ' Alternates White and WhiteSmoke lines. Because the slip header resets i to 0, the first
-        ' line of every slip is white.
-        If Me.i Mod 2 = 0 Then
+        ' Alternates White and WhiteSmoke lines. Because the slip header resets mintDetailCnt to 0,
+        ' the first line of every slip is white.
+        If Me.mintDetailCnt Mod 2 = 0 Then
             Me.Detail.BackColor = Color.White
         Else
             Me.Detail.BackColor = Color.WhiteSmoke
         End If
-        Me.i += 1
+        Me.mintDetailCnt += 1
     End Sub
     '//**************************************************************************
     '//  Name     : GrpHDENP_Format()
@@ -249,7 +250,7 @@ Partial Public Class RptSY0763_Out
     Private Sub GrpHDENP_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpHDENP.Format
 
         ' Restarts the banding for each slip.
-        Me.i = 0
+        Me.mintDetailCnt = 0
         ' Memos over 50 characters get the taller 0.375-inch header, which leaves room for the
         ' longer text. Shorter memos get 0.27 inch.
         If lblMEMO1.Text.Length > 50 Then
@@ -267,7 +268,7 @@ Partial Public Class RptSY0763_Out
 
         ' Resets the banding so the next slip starts on a white line, whatever the line count of
         ' this one.
-        Me.i = 0
+        Me.mintDetailCnt = 0
 
     End Sub
     '//**************************************************************************
@@ -277,7 +278,7 @@ Partial Public Class RptSY0763_Out
     Private Sub GrpFTENPO_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpFTENPO.Format
 
         ' Resets the banding at the end of each store as well.
-        Me.i = 0
+        Me.mintDetailCnt = 0
 
     End Sub
     '//**************************************************************************
@@ -295,7 +296,7 @@ Partial Public Class RptSY0763_Out
         Dim dtvRowView As DataRowView
         Dim sort_dtbTitle_New As DataTable
 
-        Call subdtbTilet_New_Set(dtbTitle)
+        Call subdtbTitle_New_Set(dtbTitle)
         '/* 2009/05/15 条件項目件数の不具合 START
         intMaxcnt = -1
         '/* 2009/05/15 条件項目件数の不具合 END
@@ -367,10 +368,10 @@ Partial Public Class RptSY0763_Out
         Me.lblH25.Text = gudt帳票ヘッダー項目Data(idx_Column).mstrHeaderNm25
     End Sub
     '//**************************************************************************
-    '//  Name     : subdtbTilet_New_Set()
+    '//  Name     : subdtbTitle_New_Set()
     '//  Param    : dtbtitle
     '//**************************************************************************
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
 
         ' These defaults matter: rows that never set TO or TOFLAG read back "" and 0, so the later
         ' CInt on TOFLAG never meets DBNull.
@@ -644,7 +645,7 @@ Partial Public Class RptSY0763_Out
                             drowTitle("POSY") = .gudt項目Data(intI).mintPosY
                             drowTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "")
                             drowTitle("FROM") = gFrmプリント範囲.txt品番From.Text
-                            drowTitle("TO") = gFrmプリント範囲.txt品番to.Text
+                            drowTitle("TO") = gFrmプリント範囲.txt品番To.Text
                             drowTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drowTitle)
                         End If

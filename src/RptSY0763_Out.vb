@@ -16,14 +16,14 @@ Partial Public Class RptSY0763_Out
     ''' Counter for the alternating detail background. The slip header and the group footers reset
     ''' it to 0, so every slip starts on a white line.
     ''' </summary>
-    Private i As Integer = 1
+    Private mintDetailCnt As Integer = 1
     Private mintGyo As Integer
     Private mintDataMax As Integer
     ''' <summary>
     ''' Read once from gDBTableM when the report object is built, not when data is fetched. Rows
     ''' added to the table after that are not printed.
     ''' </summary>
-    Private mintDitailMax As Integer = gDBTableM.Rows.Count
+    Private mintDetailMax As Integer = gDBTableM.Rows.Count
     Private mintMaxPage As Integer
     Private mintPage As Integer
     Private mbln1LinePrint As Boolean

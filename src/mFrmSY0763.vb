@@ -196,7 +196,7 @@ Public Class mFrmSY0763
     ''' This form stays disabled and tiny. On Shown it hands its settings to gFrmプリント範囲, shows that
     ''' form modally, and closes itself when that form returns.
     ''' </summary>
-    Private Sub FrmSY0000_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
+    Private Sub mFrmSY0763_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
 
         Dim intWk As Integer
 
@@ -860,14 +860,14 @@ Public Class mFrmSY0763
         'カレントパス取得
         mstrXml画面定義_File = gstrAPL_PATH & mstr画面定義_File
 
-        Dim objRserve As System.IO.StreamReader
+        Dim objReader As System.IO.StreamReader
         Dim Xmlデータ As XmlData
 
         ' The file is read and written as Shift_JIS and must stay in that encoding. When the file
         ' is missing, the defaults are written first and then parsed the same way.
         If File.Exists(mstrXml画面定義_File) Then
             '' ファイルをオープン
-            objRserve = New System.IO.StreamReader(mstrXml画面定義_File, Shift_JIS)
+            objReader = New System.IO.StreamReader(mstrXml画面定義_File, Shift_JIS)
             Try
                 'シリアル化を使用して保存データを読み込む
                 Dim xmlSettings As New XmlReaderSettings
@@ -875,9 +875,9 @@ Public Class mFrmSY0763
                 ' no outside resource is loaded.
                 xmlSettings.DtdProcessing = DtdProcessing.Prohibit
                 xmlSettings.XmlResolver = Nothing
-                mXml画面定義 = CType(serializer.Deserialize(XmlReader.Create(objRserve, xmlSettings)), XmlData)
+                mXml画面定義 = CType(serializer.Deserialize(XmlReader.Create(objReader, xmlSettings)), XmlData)
                 ' ファイルクローズ
-                objRserve.Close()
+                objReader.Close()
                 ' XML の内容すべてを項目Dataにセット
                 Call subXml_to_項目Data()
             Catch ex As Exception
@@ -888,7 +888,7 @@ Public Class mFrmSY0763
                     End If
                 End With
 
-                objRserve.Close()
+                objReader.Close()
                 Me.Close()
 
             End Try
@@ -973,8 +973,8 @@ Public Class mFrmSY0763
         ''  配列に画面初期値を設定する
         '// タイトル
         gudt項目Data(0).mintHome = 14
-        Dim Taitleary() As String = Split(mXml画面定義.Xmlタイトル, ",")
-        Call sub各項目定義変換処理(Taitleary, 0)
+        Dim Titleary() As String = Split(mXml画面定義.Xmlタイトル, ",")
+        Call sub各項目定義変換処理(Titleary, 0)
         '' 店舗
         Dim Tenary() As String = Split(mXml画面定義.Xml店舗, ",")
         Call sub各項目定義変換処理(Tenary, C_店舗)
@@ -1021,17 +1021,17 @@ Public Class mFrmSY0763
         Dim Renum() As String = Split(mXml画面定義.Xmlレジ, ",")
         Call sub各項目定義変換処理(Renum, C_レジ)
         '' 品番
-        Dim Muke() As String = Split(mXml画面定義.Xml品番, ",")
-        Call sub各項目定義変換処理(Muke, C_品番)
+        Dim Hinbanary() As String = Split(mXml画面定義.Xml品番, ",")
+        Call sub各項目定義変換処理(Hinbanary, C_品番)
         '' カラー
-        Dim sakuhin() As String = Split(mXml画面定義.Xmlカラー, ",")
-        Call sub各項目定義変換処理(sakuhin, C_カラー)
+        Dim Colorary() As String = Split(mXml画面定義.Xmlカラー, ",")
+        Call sub各項目定義変換処理(Colorary, C_カラー)
         '' サイズ
-        Dim sinbun() As String = Split(mXml画面定義.Xmlサイズ, ",")
-        Call sub各項目定義変換処理(sinbun, C_サイズ)
+        Dim Sizeary() As String = Split(mXml画面定義.Xmlサイズ, ",")
+        Call sub各項目定義変換処理(Sizeary, C_サイズ)
         '' 季節
-        Dim jyatto() As String = Split(mXml画面定義.Xml季節, ",")
-        Call sub各項目定義変換処理(jyatto, C_季節)  '
+        Dim Kisetuary() As String = Split(mXml画面定義.Xml季節, ",")
+        Call sub各項目定義変換処理(Kisetuary, C_季節)  '
         ' 伝票日付
         Dim Denpyou() As String = Split(mXml画面定義.Xml年月日, ",")
         Call sub各項目定義変換処理(Denpyou, C_年月日)  '
@@ -1261,15 +1261,15 @@ Public Class mFrmSY0763
         For i = 0 To strData.GetUpperBound(0)
             Select Case i
                 Case 0
-                    gudtCommandData(1).mstrConnand = strData(0)
+                    gudtCommandData(1).mstrCommand = strData(0)
                 Case 1
-                    gudtCommandData(2).mstrConnand = strData(1)
+                    gudtCommandData(2).mstrCommand = strData(1)
                 Case 2
-                    gudtCommandData(3).mstrConnand = strData(2)
+                    gudtCommandData(3).mstrCommand = strData(2)
                 Case 3
-                    gudtCommandData(4).mstrConnand = strData(3)
+                    gudtCommandData(4).mstrCommand = strData(3)
                 Case 4
-                    gudtCommandData(5).mstrConnand = strData(4)
+                    gudtCommandData(5).mstrCommand = strData(4)
 
             End Select
 
@@ -1827,7 +1827,7 @@ Public Class mFrmSY0763
     ''' 250 gives " BETWEEN 100 AND 250".
     ''' </summary>
     Private Sub EditFilter()
-        Dim fncLong_From, fncLong_TO As Long
+        Dim lngFrom, lngTo As Long
         Dim arystrWClass() As String
         Dim index As Integer
 
@@ -1841,46 +1841,46 @@ Public Class mFrmSY0763
             If gintIni処理店舗 = 99999 Then        '処理店舗=99999の時は本支店合計可
                 If CLng(gFrmプリント範囲.txt店舗From.Text) = 0 And CLng(gFrmプリント範囲.txt店舗To.Text) >= 99999 Then
                 Else
-                    fncLong_From = CLng(gFrmプリント範囲.txt店舗From.Text)
-                    fncLong_TO = CLng(gFrmプリント範囲.txt店舗To.Text)
+                    lngFrom = CLng(gFrmプリント範囲.txt店舗From.Text)
+                    lngTo = CLng(gFrmプリント範囲.txt店舗To.Text)
                 End If
             Else
-                fncLong_From = gintIni処理店舗
-                fncLong_TO = gintIni処理店舗
+                lngFrom = gintIni処理店舗
+                lngTo = gintIni処理店舗
             End If
         End If
-        ' fncLong_From and fncLong_TO start at 0, so no store filter is set when the store item's
+        ' lngFrom and lngTo start at 0, so no store filter is set when the store item's
         ' Flag is not 1.
-        If 0 < fncLong_From And 0 < fncLong_TO Then
-            If fncLong_From = fncLong_TO Then
-                strFilter(0) = " = " & fncLong_From
+        If 0 < lngFrom And 0 < lngTo Then
+            If lngFrom = lngTo Then
+                strFilter(0) = " = " & lngFrom
             Else
-                strFilter(0) = " BETWEEN " & fncLong_From & " AND " & fncLong_TO
+                strFilter(0) = " BETWEEN " & lngFrom & " AND " & lngTo
             End If
         End If
         '日付
-        fncLong_From = 0
-        fncLong_TO = 0
+        lngFrom = 0
+        lngTo = 0
         ' The slashes are removed, so a date typed as yyyy/MM/dd becomes the number yyyyMMdd for
         ' the comparison. The To date is read only when ToTxtFlag is 1. Otherwise TO stays 0 and
         ' no date filter is set at all.
-        fncLong_From = CLng(Replace(gFrmプリント範囲.txt日付From.Text, "/", ""))
+        lngFrom = CLng(Replace(gFrmプリント範囲.txt日付From.Text, "/", ""))
         If gudt項目Data(C_日付).mintToTxtFlag = 1 Then
-            fncLong_TO = CLng(Replace(gFrmプリント範囲.txt日付To.Text, "/", ""))
+            lngTo = CLng(Replace(gFrmプリント範囲.txt日付To.Text, "/", ""))
         End If
 
         If gudt項目Data(C_日付).mintFlag = 1 Then
-            If 0 < fncLong_From And 0 < fncLong_TO Then
-                If fncLong_From = fncLong_TO Then
-                    strFilter(1) = " = " & fncLong_From
+            If 0 < lngFrom And 0 < lngTo Then
+                If lngFrom = lngTo Then
+                    strFilter(1) = " = " & lngFrom
                 Else
-                    strFilter(1) = " BETWEEN " & fncLong_From & " AND " & fncLong_TO
+                    strFilter(1) = " BETWEEN " & lngFrom & " AND " & lngTo
                 End If
             End If
         End If
         '   移動先店舗
-        fncLong_From = 0
-        fncLong_TO = 0
+        lngFrom = 0
+        lngTo = 0
         ' The settings for 移動先店舗 are in slot C_レポートF, which subXml_to_項目Data fills from Xml店舗１.
         ' The same 処理店舗 rule as for the order store applies.
         If gudt項目Data(C_レポートF).mintFlag = 1 Then
@@ -1888,99 +1888,99 @@ Public Class mFrmSY0763
             If gintIni処理店舗 = 99999 Then        '処理店舗=99999の時は本支店合計可
                 If CLng(gFrmプリント範囲.txt店舗１From.Text) = 0 And CLng(gFrmプリント範囲.txt店舗１To.Text) >= 99999 Then
                 Else
-                    fncLong_From = CLng(gFrmプリント範囲.txt店舗１From.Text)
-                    fncLong_TO = CLng(gFrmプリント範囲.txt店舗１To.Text)
+                    lngFrom = CLng(gFrmプリント範囲.txt店舗１From.Text)
+                    lngTo = CLng(gFrmプリント範囲.txt店舗１To.Text)
                 End If
             Else
-                fncLong_From = gintIni処理店舗
-                fncLong_TO = gintIni処理店舗
+                lngFrom = gintIni処理店舗
+                lngTo = gintIni処理店舗
             End If
         End If
 
-        If 0 < fncLong_From And 0 < fncLong_TO Then
-            If fncLong_From = fncLong_TO Then
-                strFilter(2) = " = " & fncLong_From
+        If 0 < lngFrom And 0 < lngTo Then
+            If lngFrom = lngTo Then
+                strFilter(2) = " = " & lngFrom
             Else
-                strFilter(2) = " BETWEEN " & fncLong_From & " AND " & fncLong_TO
+                strFilter(2) = " BETWEEN " & lngFrom & " AND " & lngTo
             End If
         End If
         '   伝票日付
-        fncLong_From = 0
-        fncLong_TO = 0
+        lngFrom = 0
+        lngTo = 0
 
         ' 伝票日付 follows the same rule as 日付, using the flags of the C_年月日 item.
-        fncLong_From = CLng(Replace(gFrmプリント範囲.txt年月日From.Text, "/", ""))
+        lngFrom = CLng(Replace(gFrmプリント範囲.txt年月日From.Text, "/", ""))
         If gudt項目Data(C_年月日).mintToTxtFlag = 1 Then
-            fncLong_TO = CLng(Replace(gFrmプリント範囲.txt年月日To.Text, "/", ""))
+            lngTo = CLng(Replace(gFrmプリント範囲.txt年月日To.Text, "/", ""))
         End If
 
         If gudt項目Data(C_年月日).mintFlag = 1 Then
-            If 0 < fncLong_From And 0 < fncLong_TO Then
-                If fncLong_From = fncLong_TO Then
-                    strFilter(3) = " = " & fncLong_From
+            If 0 < lngFrom And 0 < lngTo Then
+                If lngFrom = lngTo Then
+                    strFilter(3) = " = " & lngFrom
                 Else
-                    strFilter(3) = " BETWEEN " & fncLong_From & " AND " & fncLong_TO
+                    strFilter(3) = " BETWEEN " & lngFrom & " AND " & lngTo
                 End If
             End If
         End If
         '   レジ番号
-        fncLong_From = 0
-        fncLong_TO = 0
+        lngFrom = 0
+        lngTo = 0
 
         If gudt項目Data(C_レジ).mintFlag = 1 Then
             ' 0 to 9999 or more means all registers, and no register filter is set.
             If CLng(gFrmプリント範囲.txtレジFrom.Text) = 0 And CLng(gFrmプリント範囲.txtレジTo.Text) >= 9999 Then
             Else
-                fncLong_From = CLng(gFrmプリント範囲.txtレジFrom.Text)
-                fncLong_TO = CLng(gFrmプリント範囲.txtレジTo.Text)
+                lngFrom = CLng(gFrmプリント範囲.txtレジFrom.Text)
+                lngTo = CLng(gFrmプリント範囲.txtレジTo.Text)
             End If
         End If
 
-        If 0 < fncLong_From And 0 < fncLong_TO Then
-            If fncLong_From = fncLong_TO Then
-                strFilter(4) = " = " & fncLong_From
+        If 0 < lngFrom And 0 < lngTo Then
+            If lngFrom = lngTo Then
+                strFilter(4) = " = " & lngFrom
             Else
-                strFilter(4) = " BETWEEN " & fncLong_From & " AND " & fncLong_TO
+                strFilter(4) = " BETWEEN " & lngFrom & " AND " & lngTo
             End If
         End If
         '   得意先
-        fncLong_From = 0
-        fncLong_TO = 0
+        lngFrom = 0
+        lngTo = 0
 
         If gudt項目Data(C_得意先).mintFlag = 1 Then
             ' 0 to 99999999999999 or more means all customers. The staff range below uses the same
             ' limit.
             If CLng(gFrmプリント範囲.txt得意先From.Text) = 0 And CLng(gFrmプリント範囲.txt得意先To.Text) >= 99999999999999 Then
             Else
-                fncLong_From = CLng(gFrmプリント範囲.txt得意先From.Text)
-                fncLong_TO = CLng(gFrmプリント範囲.txt得意先To.Text)
+                lngFrom = CLng(gFrmプリント範囲.txt得意先From.Text)
+                lngTo = CLng(gFrmプリント範囲.txt得意先To.Text)
             End If
         End If
 
-        If 0 < fncLong_From And 0 < fncLong_TO Then
-            If fncLong_From = fncLong_TO Then
-                strFilter(5) = " = " & fncLong_From
+        If 0 < lngFrom And 0 < lngTo Then
+            If lngFrom = lngTo Then
+                strFilter(5) = " = " & lngFrom
             Else
-                strFilter(5) = " BETWEEN " & fncLong_From & " AND " & fncLong_TO
+                strFilter(5) = " BETWEEN " & lngFrom & " AND " & lngTo
             End If
         End If
         '   担当者
-        fncLong_From = 0
-        fncLong_TO = 0
+        lngFrom = 0
+        lngTo = 0
 
         If gudt項目Data(C_担当者).mintFlag = 1 Then
             If CLng(gFrmプリント範囲.txt担当者From.Text) = 0 And CLng(gFrmプリント範囲.txt担当者To.Text) >= 99999999999999 Then
             Else
-                fncLong_From = CLng(gFrmプリント範囲.txt担当者From.Text)
-                fncLong_TO = CLng(gFrmプリント範囲.txt担当者To.Text)
+                lngFrom = CLng(gFrmプリント範囲.txt担当者From.Text)
+                lngTo = CLng(gFrmプリント範囲.txt担当者To.Text)
             End If
         End If
 
-        If 0 < fncLong_From And 0 < fncLong_TO Then
-            If fncLong_From = fncLong_TO Then
-                strFilter(6) = " = " & fncLong_From
+        If 0 < lngFrom And 0 < lngTo Then
+            If lngFrom = lngTo Then
+                strFilter(6) = " = " & lngFrom
             Else
-                strFilter(6) = " BETWEEN " & fncLong_From & " AND " & fncLong_TO
+                strFilter(6) = " BETWEEN " & lngFrom & " AND " & lngTo
             End If
         End If
         ' Only statuses 1 and 3 go into strFilter(7). Status 2 has its own SELECT in Fncデータ取得実行.

@@ -7,7 +7,7 @@ Public Module modSY0763
 
 #Region "構造体"
     Public Structure udtCommandData
-        Public mstrConnand As String
+        Public mstrCommand As String
     End Structure
 
     Public Structure udt項目Data

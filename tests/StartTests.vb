@@ -20,7 +20,7 @@ Public Class StartTests
                   Assert.True(f.chk1_1.Checked And Not f.chk1_2.Checked And Not f.chk1_3.Checked)
                   Assert.False(f.mblnERR_On)
                   ' The command line reaches slots 1.. of the range form, split at the commas.
-                  Assert.Equal(Split(Command(), ",")(0), f.gudtCommandData(1).mstrConnand)
+                  Assert.Equal(Split(Command(), ",")(0), f.gudtCommandData(1).mstrCommand)
               End Sub).Key(1).Run()
         Assert.Null(gFrmプリント範囲)
         Assert.Contains("売上モニター", File.ReadAllText(Script.DefinitionFile, Text.Encoding.GetEncoding("Shift_JIS")))
