@@ -127,8 +127,6 @@ Partial Public Class RptSY0763_Out
     ''' empty table the first call already sets EOF.
     ''' </summary>
     Private Sub RptSY0763_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
-        Dim intCOLUM_MAX As Integer = gDBTableM.Columns.Count
-        Dim idx_Column As Integer = 0
 
         If mintI > mintDetailMax - 1 Then
             eArgs.EOF = True

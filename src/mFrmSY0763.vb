@@ -555,9 +555,6 @@ Public Class mFrmSY0763
     ''' </summary>
     Private Sub subＣＳＶ書出処理()
 
-        Dim strFileName As String
-        Dim intStatus As Integer
-
         ' メッセージ表示
         With gobjCommDB                         '002
             ' C_委託T (26) and C_レポートF (27) are used here as message numbers. Their values, not
@@ -581,11 +578,9 @@ Public Class mFrmSY0763
         gobjCommDB.mstrCSV_Write_Filter = "CSVファイル(*.csv)|*.CSV"
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
-        intStatus = gobjCommDB.mintCSV_Write_Status
         ' Only status 0 goes on to write. Status 1, status 2 and any other value just show their
         ' message.
-        Select Case intStatus
+        Select Case gobjCommDB.mintCSV_Write_Status
             Case 0                              ' 正常終了
                 With gobjCommDB
                     If .FncGET_MSG(C_委託T, C_委託T) Then
@@ -735,9 +730,7 @@ Public Class mFrmSY0763
     Private Function fncCSV_Write_Item() As Boolean
 
         Dim cnt As Integer
-        Dim intColcnt As Integer
 
-        intColcnt = gDBTableM.Columns.Count
         cnt = 0
 
         ' The progress bar runs from 0 to the number of rows and advances once per written line.
@@ -861,7 +854,6 @@ Public Class mFrmSY0763
         mstrXml画面定義_File = gstrAPL_PATH & mstr画面定義_File
 
         Dim objReader As System.IO.StreamReader
-        Dim Xmlデータ As XmlData
 
         ' The file is read and written as Shift_JIS and must stay in that encoding. When the file
         ' is missing, the defaults are written first and then parsed the same way.
@@ -1103,10 +1095,7 @@ Public Class mFrmSY0763
     ''' Eight boxes follow, each with four fields (flag, X, Y, caption), from field 7 to field 38,
     ''' so a line needs 39 fields. CBool turns "1" and "0" into True and False.
     ''' </summary>
-    Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-
-        Dim intWk As Integer
-        intWk = intI                                     'チェックボックス名称項目（開始）
+    Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal intWk As Integer)
 
         gudtチェックボックス項目Data(intWk).mintFlag = CInt(strData(1))               'チェックボックスＩｄ
         gudtチェックボックス項目Data(intWk).mstrGbxNm = strData(2)               'チェックボックス名称フラグ
@@ -1154,10 +1143,7 @@ Public Class mFrmSY0763
     ''' Same layout as the checkbox lines. The full-width space before Dummy in the default lines
     ''' does no harm, because field 0 is never read.
     ''' </summary>
-    Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-
-        Dim intWk As Integer
-        intWk = intI                                     'チェックボックス名称項目（開始）
+    Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal intWk As Integer)
 
         gudtラジオボックス項目Data(intWk).mintFlag = CInt(strData(1))               'チェックボックスＩｄ
         gudtラジオボックス項目Data(intWk).mstrGbxNm = strData(2)               'チェックボックス名称フラグ
@@ -1206,10 +1192,7 @@ Public Class mFrmSY0763
     ''' 19 fields. For example, in Xml店舗, Flag "0001" becomes 1, InitTo "0000000099999" becomes
     ''' 99999 and NnsMaxByte "0000000005" becomes 5.
     ''' </summary>
-    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-
-        Dim intWk As Integer
-        intWk = intI
+    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intWk As Integer)
 
         gudt項目Data(intWk).mstrName = strData(1)
         gudt項目Data(intWk).mintFlag = CInt(strData(2))
@@ -1232,8 +1215,8 @@ Public Class mFrmSY0763
 
         ' The 品番 limits stay as text because they may hold letters; the default To value is all
         ' "z". Every other item goes through CLng, which throws on such text.
-        If intI = C_品番 Then
-            gudt項目Data(intWk).mstrInitFrom = CStr(strData(13))
+        If intWk = C_品番 Then
+            gudt項目Data(intWk).mstrInitFrom = strData(13)
             gudt項目Data(intWk).mstrInitTo = strData(14).Trim
         Else
 
@@ -1279,11 +1262,9 @@ Public Class mFrmSY0763
     End Sub
 
     '帳票ヘッダー項目定義
-    Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
+    Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intWk As Integer)
         ' Field 0 of a header line is only its label (帳表, CSV, Dummy), and fields 1 to 30 become
         ' mstrHeaderNm1 to 30. A line with fewer than 31 fields makes this read throw.
-        Dim intWk As Integer
-        intWk = intI
 
         gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm0 = strData(0).Trim
         gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm1 = strData(1)
@@ -1815,7 +1796,6 @@ Public Class mFrmSY0763
             Fncデータ取得実行 = False
             Exit Function
         End If
-        Exit Function
 
     End Function
 
@@ -2147,7 +2127,6 @@ Public Class mFrmSY0763
     ''' </summary>
     Private Sub gFrmプリント範囲_Out(ByVal e As Integer)
         Dim frmRptPrint As New mFrmRptPrint
-        Dim intStatus As Integer
 
         With gFrmプリント範囲
             .CntFP.mcntFPintPbar(0) = 20
@@ -2219,16 +2198,13 @@ Public Class mFrmSY0763
                             gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                             ' For PDF the file is chosen only after the data is fetched. The
                             ' report form opens only when that choice ended with status 0.
-                            intStatus = subPDFFile_Out()
-                            If intStatus = 0 Then
+                            If subPDFFile_Out() = 0 Then
                                 gintPrintType = 3
                                 frmRptPrint.ShowDialog()
                                 frmRptPrint = Nothing
                             End If
                         Else
-                            With gobjCommDB
-                                gFrmプリント範囲.CntFP.mcntFPstrMsg = ""
-                            End With
+                            gFrmプリント範囲.CntFP.mcntFPstrMsg = ""
                             .CntFP.cntsubFP_Disp(5)
                         End If
                     End If
@@ -2246,7 +2222,6 @@ Public Class mFrmSY0763
                     gFrmプリント範囲.CntFP.cntsubFP_Disp(6)
             End Select
         End With
-        e = 0
     End Sub
 
     ''' <summary>
@@ -2285,7 +2260,6 @@ Public Class mFrmSY0763
     ''' numbers.
     ''' </summary>
     Private Function subPDFFile_Out() As Integer
-        Dim strFileName As String
         Dim intStatus As Integer
 
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ書出し"
@@ -2294,7 +2268,6 @@ Public Class mFrmSY0763
         gobjCommDB.mstrCSV_Write_Filter = "PDFファイル(*.pdf)|*.PDF"
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
         intStatus = gobjCommDB.mintCSV_Write_Status
         Select Case intStatus
             Case 0                              ' 正常終了
@@ -2375,10 +2348,5 @@ Public Class mFrmSY0763
         Public Xml帳票ヘッダーD As String
         Public Xmlプリンター As String
     End Structure
-
-    Private Enum test
-        test01
-        test02
-    End Enum
 
 End Class
