@@ -103,13 +103,14 @@ Public Class mFrmSY0763
     Private Const C_年月日２ As Integer = 21
     Private Const C_年月日３ As Integer = 22
     Private Const C_年月日４ As Integer = 23
+    Private Const C_店舗１ As Integer = 27
+    Private Const C_テンダー As Integer = 28
 
 #End Region
 #Region "項目 Flag 定数"
     ''' <summary>
     ''' Flag and title slots follow the item number n: the Flag slot is 2n−1 and the title slot is
-    ''' 2n. For example, 店舗 1 gives 1 and 2, and 季節 19 gives 37 and 38. These constants are also
-    ''' used elsewhere as array indexes and as message numbers.
+    ''' 2n. For example, 店舗 1 gives 1 and 2, and 季節 19 gives 37 and 38.
     ''' </summary>
     Private Const C_店舗F As Integer = 1
     Private Const C_年月F As Integer = 3
@@ -557,9 +558,7 @@ Public Class mFrmSY0763
 
         ' メッセージ表示
         With gobjCommDB                         '002
-            ' C_委託T (26) and C_レポートF (27) are used here as message numbers. Their values, not
-            ' their names, pick the text.
-            If .FncGET_MSG(C_委託T, C_委託T) Then  '002
+            If .FncGET_MSG(26, 26) Then  '002
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
             End If
         End With
@@ -583,7 +582,7 @@ Public Class mFrmSY0763
         Select Case gobjCommDB.mintCSV_Write_Status
             Case 0                              ' 正常終了
                 With gobjCommDB
-                    If .FncGET_MSG(C_委託T, C_委託T) Then
+                    If .FncGET_MSG(26, 26) Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1          ' "ＣＳＶファイル作成中"
                     End If
                 End With
@@ -591,7 +590,7 @@ Public Class mFrmSY0763
                 If fncCSV_Write_Head() Then                ' 一行目ヘッダー作成
                     If fncCSV_Write_Item() Then
                         With gobjCommDB
-                            If .FncGET_MSG(C_レポートF, C_レポートF) Then
+                            If .FncGET_MSG(27, 27) Then
                                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1          ' "ＣＳＶファイル作成終了"
                             End If
                         End With
@@ -1046,15 +1045,13 @@ Public Class mFrmSY0763
         If mXml画面定義.Xml店舗１ = Nothing Then
         Else
             Dim TENPO1() As String = Split(mXml画面定義.Xml店舗１, ",")
-            ' Xml店舗１ goes into slot C_レポートF (27) and Xmlテンダー into slot C_レポートT (28). EditFilter
-            ' reads the 移動先店舗 settings from slot 27.
-            Call sub各項目定義変換処理(TENPO1, C_レポートF)  '
+            Call sub各項目定義変換処理(TENPO1, C_店舗１)  '
         End If
 
         If mXml画面定義.Xmlテンダー = Nothing Then
         Else
             Dim Tenda() As String = Split(mXml画面定義.Xmlテンダー, ",")
-            Call sub各項目定義変換処理(Tenda, C_レポートT)  '
+            Call sub各項目定義変換処理(Tenda, C_テンダー)  '
         End If
 
         '' チェックボックス選択
@@ -1291,16 +1288,13 @@ Public Class mFrmSY0763
         gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm21 = strData(21)
         gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm22 = strData(22)
         gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm23 = strData(23)
-
-        ' C_クラスT to C_レジT are 24 to 30, so mstrHeaderNm24 to mstrHeaderNm30 take fields 24 to 30,
-        ' just like the lines above. Changing those constants would move these headers.
-        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm24 = strData(C_クラスT)
-        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm25 = strData(C_委託F)
-        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm26 = strData(C_委託T)
-        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm27 = strData(C_レポートF)
-        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm28 = strData(C_レポートT)
-        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm29 = strData(C_レジF)
-        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm30 = strData(C_レジT)
+        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm24 = strData(24)
+        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm25 = strData(25)
+        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm26 = strData(26)
+        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm27 = strData(27)
+        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm28 = strData(28)
+        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm29 = strData(29)
+        gudt帳票ヘッダー項目Data(intWk).mstrHeaderNm30 = strData(30)
 
     End Sub
 
@@ -1861,9 +1855,9 @@ Public Class mFrmSY0763
         '   移動先店舗
         lngFrom = 0
         lngTo = 0
-        ' The settings for 移動先店舗 are in slot C_レポートF, which subXml_to_項目Data fills from Xml店舗１.
-        ' The same 処理店舗 rule as for the order store applies.
-        If gudt項目Data(C_レポートF).mintFlag = 1 Then
+        ' The settings for 移動先店舗 are those of Xml店舗１. The same 処理店舗 rule as for the order store
+        ' applies.
+        If gudt項目Data(C_店舗１).mintFlag = 1 Then
 
             If gintIni処理店舗 = 99999 Then        '処理店舗=99999の時は本支店合計可
                 If CLng(gFrmプリント範囲.txt店舗１From.Text) = 0 And CLng(gFrmプリント範囲.txt店舗１To.Text) >= 99999 Then
@@ -2256,8 +2250,7 @@ Public Class mFrmSY0763
 
     ''' <summary>
     ''' Uses the same save-dialog fields of gobjCommDB as the CSV export, with a PDF filter and the
-    ''' PDF folder, and returns the dialog status. Message numbers come from C_レジF (29) and fixed
-    ''' numbers.
+    ''' PDF folder, and returns the dialog status.
     ''' </summary>
     Private Function subPDFFile_Out() As Integer
         Dim intStatus As Integer
@@ -2272,7 +2265,7 @@ Public Class mFrmSY0763
         Select Case intStatus
             Case 0                              ' 正常終了
                 With gobjCommDB
-                    If .FncGET_MSG(C_レジF, C_レジF) Then
+                    If .FncGET_MSG(29, 29) Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
