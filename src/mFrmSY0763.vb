@@ -6,8 +6,8 @@ Imports System.Xml
 Imports System.Xml.Serialization
 Imports System.IO
 Imports System.Data.OracleClient
-Imports ActiveReports
-Imports ActiveReports.Document
+Imports DataDynamics.ActiveReports
+Imports DataDynamics.ActiveReports.Document
 
 
 Public Class mFrmSY0763
